@@ -447,6 +447,30 @@ Public Class frm_main
         f.SetName(name)
         Return f
     End Function
+    Private Function CreateTube(ByVal d_out As Double, ByVal d_in As Double, ByVal name As String) As Features.Feature
+        Dim b As Features.Tube = Nothing
+        Dim tb As Features.TubeBuilder = wp.Features.CreateTubeBuilder(b)
+        tb.OuterDiameter.RightHandSide = d_out.ToString
+        tb.InnerDiameter.RightHandSide = d_in.ToString
+        ' The path follows the centreline: each line, as its trim where one was built, then the arc
+        ' after it, since afeats(k) sits between lfeats(k) and lfeats(k+1).
+        Dim path As New List(Of Curve)
+        For idx As Integer = 0 To lfeats.Count - 1
+            Dim tr_name As String = "TRIM " & idx + 1
+            Dim tr As Features.Feature = tfeats.Find(Function(t) t.Name = tr_name)
+            If tr Is Nothing Then tr = lfeats(idx)
+            path.Add(tr.GetEntities()(0))
+            If idx < afeats.Count Then path.Add(afeats(idx).GetEntities()(0))
+        Next
+        Dim sect_line As Line = path(0)
+        Dim smr_col(0 To 0) As SelectionIntentRule
+        smr_col(0) = wp.ScRuleFactory.CreateRuleCurveDumb(path.ToArray)
+        tb.PathSection.AddToSection(smr_col, sect_line, Nothing, Nothing, sect_line.StartPoint, Section.Mode.Create, False)
+        Dim f As Features.Feature = tb.CommitFeature
+        tb.Destroy()
+        f.SetName(name)
+        Return f
+    End Function
     Private Function LineAssoCommonAbs(ByVal sp As Point, ByVal ep As Point, ByVal name As String) As Features.Feature
         Dim lb As Features.AssociativeLineBuilder
         Dim b As Features.AssociativeLine = Nothing
