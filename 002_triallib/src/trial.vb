@@ -30,7 +30,7 @@ Public Class trial
         ivect = setlen(Convert.FromBase64String(ik), 8)
         Me.ek = setlen(Convert.FromBase64String(ek), 24)
         Dim rk As RegKey = rkn("sw")
-        Dim fsc As Object = Registry.GetValue(rk.Path, "FSCode", "NoKey")
+        Dim fsc As Object = reg_value(rk.Path, "FSCode", "NoKey")
         Me.code = ""
         If fsc IsNot Nothing Then Me.code = fsc
 
@@ -209,6 +209,16 @@ Public Class trial
         Return rk
     End Function
 
+    ''' <summary>
+    ''' Registry.GetValue, answering Nothing for a key that does not exist, as .NET Framework does.
+    ''' </summary>
+    Private Function reg_value(ByVal path As String, ByVal name As String, ByVal def As Object) As Object
+        Using key As RegistryKey = Registry.LocalMachine.OpenSubKey(path.Substring(path.IndexOf("\") + 1))
+            If key Is Nothing Then Return Nothing
+        End Using
+        Return Registry.GetValue(path, name, def)
+    End Function
+
     Protected Function write_fsc() As RegKey
         Dim rk2 As RegKey = rkn("sw")
         Try
@@ -228,7 +238,7 @@ Public Class trial
         Dim v As Object
         Dim v2 As String = ""
         For Each vp In rk2.Values
-            v = Registry.GetValue(rk2.Path, vp.Key, kref)
+            v = reg_value(rk2.Path, vp.Key, kref)
             If v Is Nothing Then
                 v2 &= "00."
             Else
@@ -236,7 +246,7 @@ Public Class trial
                 If (CStr(v) = vp.Value) Then v2 &= "1." Else v2 &= "0."
             End If
         Next
-        Dim code As String = Registry.GetValue(rk2.Path, "FSCode", kref)
+        Dim code As String = reg_value(rk2.Path, "FSCode", kref)
         v2 &= code
         If v2.EndsWith(".") Then v2 = v2.Remove(v2.LastIndexOf("."))
         Return v2
@@ -266,7 +276,7 @@ Public Class trial
         Dim v As Object
         Dim v2 As String = ""
         For Each vp In rk2.Values
-            v = Registry.GetValue(rk2.Path, vp.Key, kref)
+            v = reg_value(rk2.Path, vp.Key, kref)
             If v Is Nothing Then
                 v2 &= "00."
             Else
@@ -276,7 +286,7 @@ Public Class trial
         Next
         For Each sk As RegKey In rk2.SubKeys
             For Each vp In sk.Values
-                v = Registry.GetValue(sk.Path, vp.Key, kref)
+                v = reg_value(sk.Path, vp.Key, kref)
                 If v Is Nothing Then
                     v2 &= "00."
                 Else
@@ -348,19 +358,19 @@ Public Class trial
                 Dim Key As Object = Nothing
                 Dim rk As RegKey = write_cls()
                 If errors(3) Then
-                    Key = Registry.GetValue(rk.Path, "", "NoKey")
+                    Key = reg_value(rk.Path, "", "NoKey")
                     If (Key IsNot Nothing) Then Registry.LocalMachine.DeleteSubKeyTree(rk.Path.Substring(rk.Path.IndexOf("\") + 1))
                 Else
                     Me.code = encr_fscode(value.ToString)
                     If errors(0) Then
-                        Key = Registry.GetValue(rk.Path, "", "NoKey")
+                        Key = reg_value(rk.Path, "", "NoKey")
                         If (Key IsNot Nothing) Then Registry.LocalMachine.DeleteSubKeyTree(rk.Path.Substring(rk.Path.IndexOf("\") + 1))
                     Else
                         Dim rk2 As RegKey = write_fsc()
                         If errors(2) Then
-                            Key = Registry.GetValue(rk2.Path, "", "NoKey")
+                            Key = reg_value(rk2.Path, "", "NoKey")
                             If (Key IsNot Nothing) Then Registry.LocalMachine.DeleteSubKeyTree(rk2.Path.Substring(rk2.Path.IndexOf("\") + 1))
-                            Key = Registry.GetValue(rk.Path, "", "NoKey")
+                            Key = reg_value(rk.Path, "", "NoKey")
                             If (Key IsNot Nothing) Then Registry.LocalMachine.DeleteSubKeyTree(rk.Path.Substring(rk.Path.IndexOf("\") + 1))
                         Else
                             My.Settings.InstallDate = Date.Now
