@@ -580,11 +580,11 @@ Public Class frm_main
         Dim r As PointConstructResult
         ' Any other code leaves r at 0, which is not OK, so picking stops.
         Select Case pres
-            Case 2
-                r = PointConstructResult.OK
             Case 3
+                r = PointConstructResult.OK
+            Case 2
                 r = PointConstructResult.Cancel
-            Case 4
+            Case 1
                 r = PointConstructResult.Back
         End Select
         Return r
@@ -593,9 +593,9 @@ Public Class frm_main
     ''' Values match the response codes returned by PointConstruct.
     ''' </summary>
     Private Enum PointConstructResult
-        OK = 2
-        Cancel = 3
-        Back = 4
+        OK = 3
+        Cancel = 2
+        Back = 1
     End Enum
     ''' <summary>
     ''' Values are compared against the raw return of PointSubfunction.

@@ -76,9 +76,9 @@ Namespace UF
         Public Function PointSubfunction(ByVal message As String, ByVal types() As Integer, ByVal count As Integer, ByVal loc() As Double) As Integer
             Return If(read_point("Point Subfunction: " & message, loc), 5, 2)
         End Function
-        ''' <summary>Responds 2 for a position, 3 for cancel.</summary>
+        ''' <summary>Responds 3 (OK) for a position, 2 for cancel.</summary>
         Public Sub PointConstruct(ByVal message As String, ByRef base_method As PointBaseMethod, ByRef point_tag As Tag, ByVal base_pt() As Double, ByRef response As Integer)
-            response = If(read_point("Point Constructor: " & message, base_pt), 2, 3)
+            response = If(read_point("Point Constructor: " & message, base_pt), 3, 2)
         End Sub
         ''' <summary>
         ''' Stands in for NX's point dialogs: prints the prompt and reads one line of three numbers,
