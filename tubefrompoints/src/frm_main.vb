@@ -343,9 +343,7 @@ Public Class frm_main
     End Sub
 
     Private Function NXObject2Point(ByVal nxo As NXObject) As Point
-        Dim pnt As Point
-        pnt = DirectCast(nxo, Point)
-        Return pnt
+        Return DirectCast(nxo, Point)
     End Function
     Private Function CreatePSet() As Features.Feature
 
@@ -358,11 +356,9 @@ Public Class frm_main
         pb.SplineCollector.ReplaceRules(smr_col, False)
         Dim f As Features.Feature = pb.CommitFeature
         pb.Destroy()
-        Dim w As DisplayableObject
         ' The point set entities are blanked after commit.
         For Each v As DisplayableObject In f.GetEntities()
-            w = v
-            w.Blank()
+            v.Blank()
         Next
 
         Return f
