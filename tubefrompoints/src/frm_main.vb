@@ -40,17 +40,17 @@ Public Class frm_main
         ufs = UFSession.GetUFSession()
         wp = sess.Parts.Work
         fmt = "F4"
-        Dim start As String = "HPX"
+        Dim no_splash_machine As String = "HPX"
         Dim t As Threading.Thread = Nothing
         ' The splash runs on its own STA thread, since a Windows Forms form needs one, except on
-        ' the machine named start.
-        If My.Computer.Name <> start Then
+        ' the machine named no_splash_machine.
+        If My.Computer.Name <> no_splash_machine Then
             t = New Threading.Thread(AddressOf show_splash)
             Dim args() As Object = {250, 3000}
             t.SetApartmentState(Threading.ApartmentState.STA)
             t.Start(args)
         End If
-        If My.Computer.Name <> start Then
+        If My.Computer.Name <> no_splash_machine Then
             ' The constructor waits for the splash to finish before the part check can show any
             ' message box.
             Threading.Thread.Sleep(3000)
@@ -601,7 +601,7 @@ Public Class frm_main
         Cancel = 2
         Position_Returned = 5
         No_Active_Part = 7
-        Disallowed_state_unable_t_bring_up_dialog = 8
+        Disallowed_state_unable_to_bring_up_dialog = 8
     End Enum
     Private Function PoiAssoCommonAbs(ByVal coords As Point3d, ByVal Name As String) As Features.Feature
         ' Coordinates go through expressions and scalars, so the point stays editable via the
@@ -735,7 +735,7 @@ Public Class frm_main
         ufs.Disp.AskClosestColor(0, col, 1, nxcol)
         Return nxcol
     End Function
-    Private Sub txt_crvrad_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txt_diam_in.KeyDown, txt_diam_out.KeyDown, txt_crvrad.KeyDown
+    Private Sub txt_crvrad_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txt_diam_in.KeyDown, txt_diam_out.KeyDown, txt_crvrad.KeyDown
         ' Enter is swallowed so the single-line box does not ding.
         If e.KeyCode = Keys.Enter Then e.SuppressKeyPress = True
     End Sub
