@@ -576,11 +576,11 @@ Public Class frm_main
         Dim r As PointConstructResult
         ' Any other code leaves r at 0, which is not OK, so picking stops.
         Select Case pres
-            Case 3
+            Case PointConstructResult.OK
                 r = PointConstructResult.OK
-            Case 2
+            Case PointConstructResult.Cancel
                 r = PointConstructResult.Cancel
-            Case 1
+            Case PointConstructResult.Back
                 r = PointConstructResult.Back
         End Select
         Return r
