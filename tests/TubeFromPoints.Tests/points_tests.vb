@@ -1,4 +1,4 @@
-Public Class points_job
+Public Class points_tests
     Inherits program_test
 
     Private Shared ReadOnly corners() As String = {"0 0 0", "100 0 0", "100 100 0", "200 100 50", ""}

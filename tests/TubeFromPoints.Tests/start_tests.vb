@@ -1,4 +1,4 @@
-Public Class start_job
+Public Class start_tests
     Inherits program_test
 
     <Fact>

@@ -1,4 +1,4 @@
-Public Class trial_job
+Public Class trial_tests
     Inherits program_test
 
     <Fact>

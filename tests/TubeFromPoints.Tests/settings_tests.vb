@@ -1,4 +1,4 @@
-Public Class settings_job
+Public Class settings_tests
     Inherits program_test
 
     <Fact>
